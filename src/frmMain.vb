@@ -283,7 +283,6 @@ Public Class frmMain
                 End If
                 StageOutboundFiles = False
             End If
-            StageOutboundFiles = True
         Catch ex As Exception
             StageOutboundFiles = False
             MyLog(ProcedureName, EventLogEntryType.Error, ex.Message)
@@ -520,8 +519,8 @@ Public Class frmMain
 
             CurentDirectory = FTPConnection1.ServerDirectory
 
-            If IsNumeric(decrypt.DecryptData(My.Settings.HostURL)) Then
-                Select Case decrypt.DecryptData(My.Settings.HostURL)
+            If IsNumeric(My.Settings.HostURL) Then
+                Select Case My.Settings.HostURL
                     Case 3, 4
                         ' The {FTPUSERNAME} placeholder is removed and the first remaining
                         ' character dropped. HostUploadPath must leave at least one character, or
@@ -679,8 +678,8 @@ Public Class frmMain
             CurentDirectory = FTPConnection1.ServerDirectory
 
             'Tests the Address it is connected to and then makes sure it is directed at the correct directory
-            If IsNumeric(decrypt.DecryptData(My.Settings.HostURL)) Then
-                Select Case decrypt.DecryptData(My.Settings.HostURL)
+            If IsNumeric(My.Settings.HostURL) Then
+                Select Case My.Settings.HostURL
                     Case 3, 4
                         'prod and stage ignore the username
                         If CurentDirectory.ToUpper <> My.Settings.HostDownloadPath.ToUpper.Replace("{FTPUSERNAME}", "") Then

@@ -53,21 +53,38 @@ Public Class Servers
 End Class
 
 Friend Module Ui
+    Private ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
+    Private UiThread As Thread
+
     ''' <summary>
-    ''' Runs a test body on an STA thread of its own, as a Windows Forms program's main thread.
+    ''' Runs a test body on the one STA thread that all tests share, as a Windows Forms program's
+    ''' main thread: Mono's WindowsFormsSynchronizationContext posts to the first UI thread only.
     ''' </summary>
     Sub Run(body As Action)
+        SyncLock Work
+            If UiThread Is Nothing Then
+                UiThread = New Thread(Sub()
+                                          For Each action In Work.GetConsumingEnumerable()
+                                              action()
+                                          Next
+                                      End Sub) With {.IsBackground = True}
+                UiThread.SetApartmentState(ApartmentState.STA)
+                UiThread.Start()
+            End If
+        End SyncLock
         Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        t.Join()
+        Using done As New ManualResetEventSlim()
+            Work.Add(Sub()
+                         Try
+                             body()
+                         Catch ex As Exception
+                             failure = ex
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
         If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
     End Sub
 

@@ -128,6 +128,10 @@ Public Class MainWindowTests
                        ' "Refresh This File List" refills the list the menu was opened on, and only that one.
                        File.WriteAllText(user.Folder("Out/PO2.edi"), "x")
                        File.WriteAllText(user.Folder("In/I2.edi"), "x")
+                       ' A right-click on the list opens the menu; Mono then sets SourceControl itself,
+                       ' which Show alone does not do there.
+                       Dim rightClick = GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                       If rightClick IsNot Nothing Then rightClick.Invoke(main.ContextMenuStripFiles, {main.ListViewOutPath})
                        main.ContextMenuStripFiles.Show(main.ListViewOutPath, New Point(0, 0))
                        main.RefreshThisListToolStripMenuItem.PerformClick()
                        main.ContextMenuStripFiles.Close()

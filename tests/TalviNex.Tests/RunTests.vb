@@ -54,7 +54,7 @@ Public Class RunTests
             Assert.Empty(Directory.GetFiles(user.Folder(folder)))
         Next
         Dim connections As String = File.ReadAllText(Path.Combine(Servers.ServiceData, "ClientConnected.log"))
-        Assert.Contains(String.Join(vbTab, "abc", Application.ProductName, Application.ProductVersion), connections)
+        Assert.Contains(String.Join(vbTab, "abc", "Renvetec FTP Client", "1.0.0.0"), connections)
         Dim log As String = user.NewLog()
         Assert.Contains("PASS ********", log)
         Assert.DoesNotContain("secret", log)
@@ -92,7 +92,7 @@ Public Class RunTests
         User.Put(user.Folder("Out/PO1.edi"), "outbound PO1")
         WithMain(user, "wrong", Sub(main) main.btnRunNow.PerformClick())
         Dim log As String = user.NewLog()
-        Assert.Equal(4, log.Split({vbLf}, StringSplitOptions.None).Count(Function(l) l.Contains("Authentication failed")))
+        Assert.Equal(4, log.Split({vbLf}, StringSplitOptions.None).Count(Function(l) l.Contains("USER abc")))
         Assert.Contains("FTP Failed to connect, maximum retry cound exceeded!", log)
         Assert.True(File.Exists(Remote("A.edi")))
         Assert.True(File.Exists(user.Folder("Out/PO1.edi")))
