@@ -166,10 +166,15 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ExitEndsTheProgramAndClosingTheWindowLogsTheShutdown()
+    Public Sub ExitEndsTheProgramOptionsSavedOnTheFirstStartStayAndClosingLogsTheShutdown()
         Dim user As New User(Servers)
-        Dim result As Tuple(Of Boolean, String) = Driver.Ends(30, "exit", "FTPUsername=abc")
-        Assert.True(result.Item1, "File > Exit did not end the program: " & result.Item2)
+        Dim home As String = user.Folder("home")
+        ' A new user's first start: Options opens, the user name is saved, then File > Exit.
+        Dim first As Tuple(Of Boolean, String) = Driver.Ends(30, home, "options")
+        Assert.True(first.Item1, "the first start did not end: " & first.Item2)
+        ' The second start finds the user name, so Options does not open before Exit.
+        Dim second As Tuple(Of Boolean, String) = Driver.Ends(30, home, "exit")
+        Assert.True(second.Item1, "the second start did not end: " & second.Item2)
         Ui.Run(Sub()
                    Dim main As New frmMain
                    main.Show()

@@ -163,7 +163,7 @@ Public Class RunTests
         File.WriteAllText(Remote("A.edi"), "inbound A")
         Dim settings As String() = {"FTPUsername", "FTPPassword", "HostURL", "OutPath", "StagingOut", "InPath", "StagingIn", "ArchPath", "RunOnce"}.
             Select(Function(name) name & "=" & CStr(Global.TalviNex.My.MySettings.Default(name))).ToArray()
-        Dim result As Tuple(Of Boolean, String) = Driver.Ends(60, {"run"}.Concat(settings).ToArray())
+        Dim result As Tuple(Of Boolean, String) = Driver.Ends(60, Nothing, {"run"}.Concat(settings).ToArray())
         Assert.True(result.Item1, "the program went on after the run: " & result.Item2)
         Assert.Equal("inbound A", File.ReadAllText(user.Folder("In/A.edi")))
     End Sub
