@@ -31,13 +31,14 @@ Module Driver
     ''' tells whether it ended within the time, and what it printed.
     ''' </summary>
     Function Ends(seconds As Integer, home As String, ParamArray args As String()) As Tuple(Of Boolean, String)
-        Dim info As New ProcessStartInfo("mono", """" & GetType(Driver).Assembly.Location & """ " & String.Join(" ", args)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim info As New ProcessStartInfo("mono", """" & GetType(Driver).Assembly.Location & """ " & String.Join(" ", args)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         If home IsNot Nothing Then info.EnvironmentVariables("HOME") = home
         Using p As Process = Process.Start(info)
             Dim output As Task(Of String) = p.StandardOutput.ReadToEndAsync()
+            Dim errors As Task(Of String) = p.StandardError.ReadToEndAsync()
             Dim ended As Boolean = p.WaitForExit(seconds * 1000)
             If Not ended Then p.Kill()
-            Return Tuple.Create(ended, output.Result)
+            Return Tuple.Create(ended, output.Result & errors.Result)
         End Using
     End Function
 End Module
