@@ -222,7 +222,7 @@ Partial Class frmMain
         '
         'btnRunNow
         '
-        Me.btnRunNow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnRunNow.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnRunNow.Location = New System.Drawing.Point(12, 67)
         Me.btnRunNow.Name = "btnRunNow"
         Me.btnRunNow.Size = New System.Drawing.Size(187, 23)
@@ -232,7 +232,7 @@ Partial Class frmMain
         '
         'chkAutoRun
         '
-        Me.chkAutoRun.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.chkAutoRun.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.chkAutoRun.AutoSize = True
         Me.chkAutoRun.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.chkAutoRun.Location = New System.Drawing.Point(12, 44)

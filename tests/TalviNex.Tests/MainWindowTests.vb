@@ -21,6 +21,8 @@ Public Class MainWindowTests
         Ui.Run(Sub()
                    Using main As New frmMain
                        main.Show()
+                       Assert.True(main.Panel1.ClientRectangle.Contains(main.btnRunNow.Bounds), "Run Now at " & main.btnRunNow.Bounds.ToString())
+                       Assert.True(main.Panel1.ClientRectangle.Contains(main.chkAutoRun.Bounds), "auto-run box at " & main.chkAutoRun.Bounds.ToString())
                        Assert.False(String.IsNullOrEmpty(Key))
                        Assert.True(main.btnRunNow.Enabled)
                        Assert.True(main.chkAutoRun.Checked)
