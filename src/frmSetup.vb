@@ -53,8 +53,10 @@ Public Class frmSetup
         My.Settings.StagingIn = txtStagingIn.Text
         My.Settings.ArchPath = txtArchPath.Text
         My.Settings.FileType = cboFileType.Text
-        My.Settings.ConnectFrequency = CInt(nudConnectFrequency.Value)
-        My.Settings.FileRefreshRate = CInt(nudFileRefreshRate.Value)
+        ' Mono's NumericUpDown can keep its old Value after a number is typed, so the number shown is
+        ' stored, kept within the box's Minimum and Maximum as the control does.
+        My.Settings.ConnectFrequency = CInt(Math.Min(Math.Max(Val(nudConnectFrequency.Text), nudConnectFrequency.Minimum), nudConnectFrequency.Maximum))
+        My.Settings.FileRefreshRate = CInt(Math.Min(Math.Max(Val(nudFileRefreshRate.Text), nudFileRefreshRate.Minimum), nudFileRefreshRate.Maximum))
         My.Settings.DoInbound = chkDoInbound.Checked
         My.Settings.RunOnce = chkRunOnce.Checked
         My.Settings.Save()

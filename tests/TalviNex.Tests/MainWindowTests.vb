@@ -73,8 +73,9 @@ Public Class MainWindowTests
                                                     f.txtHostUploadPath.Text = "/{FTPUSERNAME}/up"
                                                     f.txtOutPath.Text = newOut
                                                     f.cboFileType.SelectedIndex = 1
-                                                    f.nudConnectFrequency.Value = 7
-                                                    f.nudFileRefreshRate.Value = 2
+                                                    ' As typing does: into each box's own edit field, Auto Run's from 0.
+                                                    f.nudConnectFrequency.Controls.OfType(Of TextBox).Single().Text = "7"
+                                                    f.nudFileRefreshRate.Controls.OfType(Of TextBox).Single().Text = "2"
                                                     f.chkDoInbound.Checked = False
                                                     f.chkRunOnce.Checked = True
                                                     f.btnSave.PerformClick()
