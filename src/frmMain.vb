@@ -633,11 +633,12 @@ Public Class frmMain
                     ' The rename swaps ".tmp" back to the local extension, e.g. "PO1<stamp>.tmp"
                     ' becomes "PO1<stamp>.edi". With no extension it becomes "PO1<stamp>".
                     MyLog(ProcedureName, EventLogEntryType.Information, "Renaming file", DestinationFile, DestinationFile.Replace(".tmp", FInfo.Extension))
-                    ' A failed rename is only logged; the local file is still deleted below.
+                    ' After a failed rename the staged copy is kept, so the next run sends it again.
                     If FTPConnection1.RenameFile(DestinationFile, DestinationFile.Replace(".tmp", FInfo.Extension)) Then
                         MyLog(ProcedureName, EventLogEntryType.SuccessAudit, "Successfully Renamed File", DestinationFile, DestinationFile.Replace(".tmp", FInfo.Extension))
                     Else
                         MyLog(ProcedureName, EventLogEntryType.FailureAudit, "Unable to rename File", DestinationFile, DestinationFile.Replace(".tmp", FInfo.Extension))
+                        Continue For
                     End If
                     Try
                         ' The archive copy already sits in ArchPath\Out, so only the staged copy

@@ -111,6 +111,23 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ARejectedRenameKeepsTheStagedFileAndTheNextRunDeliversIt()
+        Dim user As New User(Servers)
+        ' A folder of the same name makes the host refuse the rename of PO1.tmp to PO1.edi.
+        Directory.CreateDirectory(Remote("ABC/IN/PO1.edi"))
+        User.Put(user.Folder("Out/PO1.edi"), "outbound PO1")
+        WithMain(user, "secret", Sub(main) main.btnRunNow.PerformClick())
+        Assert.Contains("Unable to rename File", user.NewLog())
+        Assert.Equal("outbound PO1", File.ReadAllText(user.Folder("StagingOut/PO1.edi")))
+
+        WithMain(user, "secret", Sub(main) main.btnRunNow.PerformClick())
+        Dim delivered As String = Directory.GetFiles(Remote("ABC/IN"), "*.edi").Single()
+        Assert.Matches("^PO1\d+\.edi$", Path.GetFileName(delivered))
+        Assert.Equal("outbound PO1", File.ReadAllText(delivered))
+        Assert.Empty(Directory.GetFiles(user.Folder("StagingOut")))
+    End Sub
+
+    <Fact>
     Public Sub APlainHostNumberIsReadPlainlyWhenSendingAndFetching()
         Dim user As New User(Servers)
         File.WriteAllText(Remote("A.edi"), "inbound A")
