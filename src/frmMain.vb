@@ -130,7 +130,7 @@ Public Class frmMain
         Dim objQuery As SelectQuery = New SelectQuery("Win32_OperatingSystem")
         Dim objSearcher As ManagementObjectSearcher = New ManagementObjectSearcher(objQuery)
 
-        Dim objItem As ManagementObject = New ManagementObject()
+        Dim objItem As ManagementObject
         For Each objItem In objSearcher.Get()
             Key = objItem("serialnumber").ToString ' get the Serial Number
         Next
@@ -227,13 +227,13 @@ Public Class frmMain
                         FileName = FInfo.Name
                         BaseName = FInfo.Name
                         'Archive File
-                        If Io.File.Exists(My.Settings.ArchPath & "\Out\" & FInfo.Name) Then
+                        If File.Exists(My.Settings.ArchPath & "\Out\" & FInfo.Name) Then
                             ' TMStr is month, day, four-digit year, hour, minute, second and
                             ' milliseconds, then the full Ticks count. Ticks is far longer than
                             ' four digits, so "0000" only sets a minimum. Each part reads Now
                             ' separately.
                             TMStr = Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Year.ToString("0000") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & Now.Millisecond.ToString("000") & Now.Ticks.ToString("0000")
-                            If FInfo.Extension.ToString.Length > 0 Then
+                            If FInfo.Extension.Length > 0 Then
                                 ' The stamp goes between the base name and the extension, e.g.
                                 ' "PO1.edi" becomes "PO1" & TMStr & ".edi".
                                 BaseName = FInfo.Name.Replace(FInfo.Extension, "") & TMStr & FInfo.Extension
@@ -251,7 +251,7 @@ Public Class frmMain
                             ' name.
                             Try
                                 BaseName = FInfo.Name
-                                If Io.File.Exists(My.Settings.StagingOut & "\" & FInfo.Name) Then
+                                If File.Exists(My.Settings.StagingOut & "\" & FInfo.Name) Then
                                     TMStr = Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Year.ToString("0000") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & Now.Millisecond.ToString("000") & Now.Ticks.ToString("0000")
                                     BaseName = FInfo.Name.Replace(FInfo.Extension, "") & TMStr & FInfo.Extension
                                 End If
@@ -313,7 +313,7 @@ Public Class frmMain
                     BaseName = FInfo.Name
                     ' An existing archive copy of the same name gets a timestamped name instead of
                     ' being replaced.
-                    If Io.File.Exists(My.Settings.ArchPath & "\in\" & FInfo.Name) Then
+                    If File.Exists(My.Settings.ArchPath & "\in\" & FInfo.Name) Then
                         TMStr = Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Year.ToString("0000") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & Now.Millisecond.ToString("000") & Now.Ticks.ToString("0000")
                         BaseName = FInfo.Name.Replace(FInfo.Extension, "") & TMStr & FInfo.Extension
                     End If
@@ -322,7 +322,7 @@ Public Class frmMain
                         Try
                             BaseName = FInfo.Name
                             ' The same rule applies to a name already present in InPath.
-                            If Io.File.Exists(My.Settings.InPath & "\" & FInfo.Name) Then
+                            If File.Exists(My.Settings.InPath & "\" & FInfo.Name) Then
                                 TMStr = Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Year.ToString("0000") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & Now.Millisecond.ToString("000") & Now.Ticks.ToString("0000")
                                 BaseName = FInfo.Name.Replace(FInfo.Extension, "") & TMStr & FInfo.Extension
                             End If
