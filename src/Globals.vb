@@ -28,8 +28,8 @@ Module Globals
     ''' Appends one line to the log file: time, procedure, type, message and the files, tab
     ''' separated.
     ''' </summary>
-    Public Sub Log(ByVal Procedure As String, ByVal Type As EventLogEntryType, ByVal Msg As String, Optional ByVal ScrFile As String = "", Optional ByVal DstFile As String = "")
-        File.AppendAllText(LogFile, String.Join(vbTab, Now.ToString("yyyy-MM-dd HH:mm:ss"), Procedure, Type.ToString, Msg, ScrFile, DstFile) & Environment.NewLine)
+    Public Sub Log(ByVal Procedure As String, ByVal Type As EventLogEntryType, ByVal Msg As String, Optional ByVal SrcFile As String = "", Optional ByVal DstFile As String = "")
+        File.AppendAllText(LogFile, String.Join(vbTab, Now.ToString("yyyy-MM-dd HH:mm:ss"), Procedure, Type.ToString, Msg, SrcFile, DstFile) & Environment.NewLine)
     End Sub
 
     ''' <summary>

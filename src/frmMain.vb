@@ -863,7 +863,7 @@ Public Class frmMain
     ''' Shows procedure and type in the status labels and repaints, then writes the same entry
     ''' through Log. Types not listed leave the type text empty.
     ''' </summary>
-    Private Sub MyLog(ByVal Procedure As String, ByVal Type As EventLogEntryType, ByVal Msg As String, Optional ByVal ScrFile As String = "", Optional ByVal DstFile As String = "")
+    Private Sub MyLog(ByVal Procedure As String, ByVal Type As EventLogEntryType, ByVal Msg As String, Optional ByVal SrcFile As String = "", Optional ByVal DstFile As String = "")
         Dim EventDefinition As String = String.Empty
         Select Case Type
             Case EventLogEntryType.Information : EventDefinition = "Information"
@@ -873,10 +873,10 @@ Public Class frmMain
             Case EventLogEntryType.Warning : EventDefinition = "Warning"
         End Select
         lblStatus1.Text = Procedure & "-" & EventDefinition
-        lblStatus2.Text = Msg & " " & ScrFile
+        lblStatus2.Text = Msg & " " & SrcFile
         My.Application.DoEvents()
 
-        Log(Procedure, Type, Msg, ScrFile, DstFile)
+        Log(Procedure, Type, Msg, SrcFile, DstFile)
     End Sub
 #End Region
 
